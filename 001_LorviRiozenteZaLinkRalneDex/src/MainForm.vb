@@ -142,7 +142,11 @@ Public Class MainForm
 
     Private Sub tbLogMessages_AppendText()
 
-        tbLogMessages.AppendText(m_LogMessageBuffer.ToString)
+        ' Mono's AppendText moves the caret to the end even for empty text, which would undo the
+        ' user's selection on every tick, so only new messages are appended.
+        If m_LogMessageBuffer.Length > 0 Then
+            tbLogMessages.AppendText(m_LogMessageBuffer.ToString)
+        End If
 
     End Sub
 
