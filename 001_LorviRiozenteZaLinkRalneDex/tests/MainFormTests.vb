@@ -74,23 +74,21 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub Rollover_PastTwentyMillionCharacters_WritesTheSequenceFileOnlyWhenChecked_AndClears()
-        Dim temp As String = Path.GetTempPath()
-        File.Delete(Path.Combine(temp, "RalneDex000.log"))
-        File.Delete(Path.Combine(temp, "RalneDex001.log"))
+        Dim logFile As String = Path.Combine(Path.GetTempPath(), "RalneDex000.log")
         ' Lines keep Mono's TextBox fast; one filling takes some seconds here.
         Dim text As String = String.Concat(Enumerable.Repeat(New String("x"c, 98) + vbCrLf, 200001))
-        Dim form As MainForm = ShowMainForm()
-        form.mnSaveAsLogFileSequence.PerformClick()
-        form.tbLogMessages.Text = text
-        Assert.True(WaitFor(Function() form.tbLogMessages.TextLength = 0, 300))
-        Assert.Equal(text, File.ReadAllText(Path.Combine(temp, "RalneDex000.log")))
-
-        form.mnSaveAsLogFileSequence.PerformClick()
-        form.tbLogMessages.Text = text
-        Assert.True(WaitFor(Function() form.tbLogMessages.TextLength = 0, 300))
-        Assert.False(File.Exists(Path.Combine(temp, "RalneDex001.log")))
-        form.Close()
-        File.Delete(Path.Combine(temp, "RalneDex000.log"))
+        For Each sequence As Boolean In {True, False}
+            File.Delete(logFile)
+            ' Filled before the form is shown, so that no tick reads the box while it fills.
+            Dim form As New MainForm()
+            If sequence Then form.mnSaveAsLogFileSequence.PerformClick()
+            form.tbLogMessages.Text = text
+            form.Show()
+            Assert.True(WaitFor(Function() form.tbLogMessages.TextLength = 0, 300))
+            Assert.Equal(sequence, File.Exists(logFile))
+            If sequence Then Assert.Equal(text, File.ReadAllText(logFile))
+            form.Close()
+        Next
     End Sub
 
     <Fact>
