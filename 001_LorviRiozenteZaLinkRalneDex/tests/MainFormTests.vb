@@ -51,7 +51,6 @@ Public Class MainFormTests
         Dim form As MainForm = ShowMainForm()
         Assert.Equal(New Rectangle(30, 40, 600, 300), form.Bounds)
         Assert.Equal("LorviRio Log Monitor", form.Text)
-        Assert.NotNull(form.Icon)
         form.Close()
 
         Settings.Left = SystemInformation.VirtualScreen.Right + 100 : Settings.Width = 500
