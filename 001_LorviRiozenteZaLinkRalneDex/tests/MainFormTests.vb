@@ -74,7 +74,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub Rollover_PastTwentyMillionCharacters_WritesTheSequenceFileOnlyWhenChecked_AndClears()
         Dim logFile As String = Path.Combine(Path.GetTempPath(), "RalneDex000.log")
-        ' Lines keep Mono's TextBox fast; one filling takes some seconds here.
+        ' Lines keep Mono's TextBox from slowing down further; one filling still takes about 1.5 minutes here.
         Dim text As String = String.Concat(Enumerable.Repeat(New String("x"c, 98) + vbCrLf, 200001))
         For Each sequence As Boolean In {True, False}
             File.Delete(logFile)
