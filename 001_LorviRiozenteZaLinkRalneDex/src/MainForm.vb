@@ -98,39 +98,41 @@ Public Class MainForm
         ' started again at the end.
         m_ViewUpdateTimer.Enabled = False
 
-        ' Save data to log file and clear if text is getting too large
-        If tbLogMessages.Text.Length > 20000000 Then
+        ' If anything in the tick throws, the timer swallows the exception; Finally still starts
+        ' it again, so later messages are shown.
+        Try
 
-            If mnSaveAsLogFileSequence.Checked Then
-                ' d03 pads the index to three digits, so index 7 gives RalneDex007.log. The index
-                ' starts at 0 on every run.
-                Dim fn As String = String.Format("RalneDex{0:d03}.log", m_LogFileIndex)
-                Dim SW As New IO.StreamWriter(My.Computer.FileSystem.CombinePath(My.Computer.FileSystem.SpecialDirectories.Temp, fn))
-                SW.Write(tbLogMessages.Text)
-                SW.Close()
-                m_LogFileIndex += 1
+            ' Save data to log file and clear if text is getting too large
+            If tbLogMessages.Text.Length > 20000000 Then
+
+                If mnSaveAsLogFileSequence.Checked Then
+                    ' d03 pads the index to three digits, so index 7 gives RalneDex007.log. The index
+                    ' starts at 0 on every run.
+                    Dim fn As String = String.Format("RalneDex{0:d03}.log", m_LogFileIndex)
+                    Dim SW As New IO.StreamWriter(My.Computer.FileSystem.CombinePath(My.Computer.FileSystem.SpecialDirectories.Temp, fn))
+                    SW.Write(tbLogMessages.Text)
+                    SW.Close()
+                    m_LogFileIndex += 1
+                End If
+
+                ' The clear must run before the append below, or the new messages would be wiped too.
+                If tbLogMessages.InvokeRequired Then
+                    tbLogMessages.Invoke(New MethodInvoker(AddressOf tbLogMessages_Clear))
+                Else
+                    tbLogMessages_Clear()
+                End If
+
             End If
 
-            ' The clear must run before the append below, or the new messages would be wiped too.
             If tbLogMessages.InvokeRequired Then
-                tbLogMessages.Invoke(New MethodInvoker(AddressOf tbLogMessages_Clear))
+                tbLogMessages.Invoke(New MethodInvoker(AddressOf tbLogMessages_AppendText))
             Else
-                tbLogMessages_Clear()
+                tbLogMessages_AppendText()
             End If
 
-        End If
-
-        If tbLogMessages.InvokeRequired Then
-            tbLogMessages.Invoke(New MethodInvoker(AddressOf tbLogMessages_AppendText))
-        Else
-            tbLogMessages_AppendText()
-        End If
-
-        ' Messages reach the screen only on a tick. The buffer is emptied after each tick so
-        ' nothing is shown twice.
-        m_LogMessageBuffer.Clear()
-
-        m_ViewUpdateTimer.Enabled = True
+        Finally
+            m_ViewUpdateTimer.Enabled = True
+        End Try
 
     End Sub
 
@@ -146,6 +148,9 @@ Public Class MainForm
         ' user's selection on every tick, so only new messages are appended.
         If m_LogMessageBuffer.Length > 0 Then
             tbLogMessages.AppendText(m_LogMessageBuffer.ToString)
+            ' Messages reach the screen only on a tick. The buffer is emptied here, on the UI thread
+            ' that fills it, so nothing is shown twice and no message arriving in between is lost.
+            m_LogMessageBuffer.Clear()
         End If
 
     End Sub

@@ -72,7 +72,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub Rollover_PastTwentyMillionCharacters_WritesTheSequenceFileOnlyWhenChecked_AndClears()
+    Public Sub Rollover_PastTwentyMillionCharacters_WritesTheSequenceFileOnlyWhenChecked_AndClears_AfterAFailedWrite()
         Dim logFile As String = Path.Combine(Path.GetTempPath(), "RalneDex000.log")
         ' Lines keep Mono's TextBox from slowing down further; one filling still takes about 1.5 minutes here.
         Dim text As String = String.Concat(Enumerable.Repeat(New String("x"c, 98) + vbCrLf, 200001))
@@ -82,7 +82,14 @@ Public Class MainFormTests
             Dim form As New MainForm()
             If sequence Then form.mnSaveAsLogFileSequence.PerformClick()
             form.tbLogMessages.Text = text
+            ' While a folder stands in the file's place, the write fails; the timer must tick on.
+            If sequence Then Directory.CreateDirectory(logFile)
             form.Show()
+            If sequence Then
+                Assert.True(WaitFor(Function() Not form.m_ViewUpdateTimer.Enabled))
+                Assert.True(WaitFor(Function() form.m_ViewUpdateTimer.Enabled, 60))
+                Directory.Delete(logFile)
+            End If
             Assert.True(WaitFor(Function() form.tbLogMessages.TextLength = 0, 300))
             Assert.Equal(sequence, File.Exists(logFile))
             If sequence Then Assert.Equal(text, File.ReadAllText(logFile))
