@@ -167,6 +167,8 @@ public class CustomUITabViewModel
             // on both success and exception paths.
             objStatusView.Close();
             objStatusViewMode = null;
+            // Also releases the file when an upload, mode switch or device cast threw after it opened.
+            objFile?.Close();
         }
     }
 
