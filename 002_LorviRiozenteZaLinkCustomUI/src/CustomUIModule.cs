@@ -10,13 +10,12 @@ namespace LorviRio.zenteZa.Link.CustomUI {
 /// <summary>
 /// The custom UI module that initializes the custom UI elements.
 /// </summary>
-public class CustomUIModule : Microsoft.Practices.Composite.Modularity.IModule,
-                              LorviRio.zenteZa.Link.Infrastructure.IUpdateSettings {
+public class CustomUIModule : IModule, IUpdateSettings {
 
-    private readonly Microsoft.Practices.Unity.IUnityContainer m_Container;
-    private readonly Microsoft.Practices.Composite.Regions.IRegionManager m_RegionManager;
-    private readonly Caliburn.PresentationFramework.ViewModels.IViewModelBinder m_Binder;
-    private readonly Caliburn.PresentationFramework.Views.IViewLocator m_ViewLocator;
+    private readonly IUnityContainer m_Container;
+    private readonly IRegionManager m_RegionManager;
+    private readonly IViewModelBinder m_Binder;
+    private readonly IViewLocator m_ViewLocator;
 
     /// <summary>
     /// Initializes a new instance of the <see cref="CustomUIModule"/>.
@@ -25,7 +24,7 @@ public class CustomUIModule : Microsoft.Practices.Composite.Modularity.IModule,
     /// <param name="regionManager">The region manager.</param>
     /// <param name="binder">The binder.</param>
     /// <param name="viewLocator">The view locator.</param>
-    public CustomUIModule(Microsoft.Practices.Unity.IUnityContainer container, Microsoft.Practices.Composite.Regions.IRegionManager regionManager, Caliburn.PresentationFramework.ViewModels.IViewModelBinder binder, Caliburn.PresentationFramework.Views.IViewLocator viewLocator) {
+    public CustomUIModule(IUnityContainer container, IRegionManager regionManager, IViewModelBinder binder, IViewLocator viewLocator) {
         m_Container = container;
         m_RegionManager = regionManager;
         m_Binder = binder;
@@ -37,13 +36,13 @@ public class CustomUIModule : Microsoft.Practices.Composite.Modularity.IModule,
     /// Adds the ribbon tab.
     /// </summary>
     public void Initialize() {
-        ((LorviRio.zenteZa.Link.Infrastructure.IUpdateSettings)this).UpdateSettings();
+        ((IUpdateSettings)this).UpdateSettings();
 
         // create and add custom ui ribbon tab
         var viewmodel = m_Container.Resolve<ICustomUITabViewModel>();
         // The located view must be a CustomUITabView, otherwise the cast throws and the tab is
         // never added.
-        var view = ((CustomUITabView)m_ViewLocator.Locate(viewmodel, null, null));
+        var view = (CustomUITabView)m_ViewLocator.Locate(viewmodel, null, null);
         // The tab item must be detached from its grid first, because a WPF element can have only
         // one logical parent and the region adds it again.
         view.Grid1.Children.Remove(view.TabCustomUI);
@@ -56,7 +55,7 @@ public class CustomUIModule : Microsoft.Practices.Composite.Modularity.IModule,
         m_RegionManager.Regions["RibbonRegion"].Add(view.TabCustomUI);
     }
 
-    void LorviRio.zenteZa.Link.Infrastructure.IUpdateSettings.UpdateSettings() {
+    void IUpdateSettings.UpdateSettings() {
         // NOOP
     }
 }
