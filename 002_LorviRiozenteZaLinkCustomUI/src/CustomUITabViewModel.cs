@@ -83,10 +83,10 @@ public class CustomUITabViewModel
         var lstErrorDevs = new List<Device>();
         var lstMPErrorDevs = new List<Device>();
 
-        StatusViewModel objStatusViewMode = new StatusViewModel();
-        objStatusViewMode.StatusInfo = string.Format(MyResource.CustomUI_SwitchingToUIMode, MyResource.CustomUI_CustomUI);
+        StatusViewModel objStatusViewModel = new StatusViewModel();
+        objStatusViewModel.StatusInfo = string.Format(MyResource.CustomUI_SwitchingToUIMode, MyResource.CustomUI_CustomUI);
         StatusView objStatusView = new StatusView();
-        objStatusView.DataContext = objStatusViewMode;
+        objStatusView.DataContext = objStatusViewModel;
         objStatusView.WindowStartupLocation = WindowStartupLocation.CenterOwner;
         // Owning the status window to the shell centres it on the main window and keeps it above
         // it.
@@ -133,7 +133,7 @@ public class CustomUITabViewModel
 
             objFile.Close();
             objStatusView.Close();
-            objStatusViewMode = null;
+            objStatusViewModel = null;
 
             // With no errors at all the success box is shown; with only invalid file results
             // nothing is shown.
@@ -166,7 +166,7 @@ public class CustomUITabViewModel
             // Also runs after the explicit close in the try block, so the status window is closed
             // on both success and exception paths.
             objStatusView.Close();
-            objStatusViewMode = null;
+            objStatusViewModel = null;
             // Also releases the file when an upload, mode switch or device cast threw after it opened.
             objFile?.Close();
         }
@@ -181,10 +181,10 @@ public class CustomUITabViewModel
         var lstErrorDevs = new List<Device>();
         var lstMPErrorDevs = new List<Device>();
 
-        StatusViewModel objStatusViewMode = new StatusViewModel();
-        objStatusViewMode.StatusInfo = string.Format(MyResource.CustomUI_SwitchingToUIMode, MyResource.CustomUI_StandardUI);
+        StatusViewModel objStatusViewModel = new StatusViewModel();
+        objStatusViewModel.StatusInfo = string.Format(MyResource.CustomUI_SwitchingToUIMode, MyResource.CustomUI_StandardUI);
         StatusView objStatusView = new StatusView();
-        objStatusView.DataContext = objStatusViewMode;
+        objStatusView.DataContext = objStatusViewModel;
         objStatusView.WindowStartupLocation = WindowStartupLocation.CenterOwner;
         objStatusView.Owner = (Window)((IViewAware)m_ShellViewModel).GetView(null);
         objStatusView.Show();
@@ -205,7 +205,7 @@ public class CustomUITabViewModel
         }
 
         objStatusView.Close();
-        objStatusViewMode = null;
+        objStatusViewModel = null;
 
         // Same reporting rules as the upload: invalid file results only suppress the success
         // message.
