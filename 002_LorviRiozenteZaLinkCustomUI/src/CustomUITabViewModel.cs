@@ -7,7 +7,6 @@ using Caliburn.PresentationFramework.Screens;
 using Caliburn.PresentationFramework.Views;
 using Microsoft.Practices.Composite.Events;
 using Microsoft.Practices.Unity;
-using Microsoft.VisualBasic.CompilerServices;
 using Microsoft.Win32;
 using LorviRio.zenteZa.Link.Infrastructure;
 using LorviRio.zenteZa.Link.Infrastructure.DeviceManagerEvents;
@@ -94,7 +93,7 @@ public class CustomUITabViewModel
         objStatusView.Show();
 
         FileStream objFile = null;
-        CommResults Result = default;
+        CommResults Result;
         try {
             // Opened once and shared by all devices; if the file cannot be opened no device is
             // contacted and only the open-file error is shown.
@@ -112,7 +111,7 @@ public class CustomUITabViewModel
                         if (Result == CommResults.cmrInvalidQspXmlFile) {
                             lstMPErrorDevs.Add(CurrentDev);
                         } else {
-                            WVDebug.DebugOut(WVDebug.DebugLevels.dlError, strMethodName + "Error while uploading Custom UI file to " + CurrentDev.LongDevInfo + " (Error: " + Conversions.ToString((int)Result) + ")");
+                            WVDebug.DebugOut(WVDebug.DebugLevels.dlError, strMethodName + "Error while uploading Custom UI file to " + CurrentDev.LongDevInfo + " (Error: " + ((int)Result).ToString() + ")");
                             lstErrorDevs.Add(CurrentDev);
                         }
                     } else {
@@ -123,7 +122,7 @@ public class CustomUITabViewModel
                             if (Result == CommResults.cmrInvalidQspXmlFile) {
                                 lstMPErrorDevs.Add(CurrentDev);
                             } else {
-                                WVDebug.DebugOut(WVDebug.DebugLevels.dlError, strMethodName + "Error while switching UI mode to Custom UI on " + CurrentDev.LongDevInfo + " (Error: " + Conversions.ToString((int)Result) + ")");
+                                WVDebug.DebugOut(WVDebug.DebugLevels.dlError, strMethodName + "Error while switching UI mode to Custom UI on " + CurrentDev.LongDevInfo + " (Error: " + ((int)Result).ToString() + ")");
                                 lstErrorDevs.Add(CurrentDev);
                             }
                         }
@@ -147,7 +146,7 @@ public class CustomUITabViewModel
                 string strErrorDevs = String.Empty;
                 // Builds a bulleted list with line breaks between entries but none after the last,
                 // e.g. two devices give "* A\r\n* B".
-                for (int i = 0, loopTo = lstErrorDevs.Count - 1; i <= loopTo; i++) {
+                for (int i = 0; i < lstErrorDevs.Count; i++) {
                     strErrorDevs += "* " + lstErrorDevs[i].LongDevInfo;
                     if (i != lstErrorDevs.Count - 1) {
                         strErrorDevs += "\r\n";
@@ -197,7 +196,7 @@ public class CustomUITabViewModel
                     if (Result == CommResults.cmrInvalidQspXmlFile) {
                         lstMPErrorDevs.Add(CurrentDev);
                     } else {
-                        WVDebug.DebugOut(WVDebug.DebugLevels.dlError, "CustomUITabViewModel.ResetToStandardUI: " + "Error while switching UI mode to Standard UI on " + CurrentDev.LongDevInfo + " (Error: " + Conversions.ToString((int)Result) + ")");
+                        WVDebug.DebugOut(WVDebug.DebugLevels.dlError, "CustomUITabViewModel.ResetToStandardUI: " + "Error while switching UI mode to Standard UI on " + CurrentDev.LongDevInfo + " (Error: " + ((int)Result).ToString() + ")");
                         lstErrorDevs.Add(CurrentDev);
                     }
                 }
@@ -217,7 +216,7 @@ public class CustomUITabViewModel
             WVMessageBoxes.MsgBox(string.Format(MyResource.CustomUI_mb_SwitchingUIModeOnAllSelectedDevicesFailed, MyResource.CustomUI_StandardUI), string.Format(MyResource.CustomUI_mb_Cap_SwitchToUIMode, MyResource.CustomUI_StandardUI), MessageBoxButton.OK, MessageBoxImage.Error);
         } else {
             string strErrorDevs = String.Empty;
-            for (int i = 0, loopTo = lstErrorDevs.Count - 1; i <= loopTo; i++) {
+            for (int i = 0; i < lstErrorDevs.Count; i++) {
                 strErrorDevs += "* " + lstErrorDevs[i].LongDevInfo;
                 if (i != lstErrorDevs.Count - 1) {
                     strErrorDevs += "\r\n";
